@@ -47,6 +47,10 @@ Class myPictureBox : Inherits PictureBox
 End Class
 
 Public Class myToolStrip : Inherits ToolStrip
+    Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' The index counts every item in Items, not just buttons. The first checked button wins, and
     ''' the result is -1 when none is checked. Setting an index that is not a button unchecks all of

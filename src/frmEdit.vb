@@ -58,6 +58,9 @@ Friend Class frmEdit
                 End With
                 c(x, y) = ind
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
+                ' The menu's item shows the cell's tile, painted or not.
+                mnuColor.Tag = If(c(x, y) <> -1, c(x, y), world(pZoom.X + x, pZoom.Y + y))
+                mnuColor.Text = "色块#" & mnuColor.Tag
                 mnu.Show(sender, e.Location)
             End If
         ElseIf sender Is Me.picChip Then
@@ -70,5 +73,24 @@ Friend Class frmEdit
                 Me.lblColor.Text = "当前色块#" & ind
             End If
         End If
+    End Sub
+    Private Sub mnuColor_Click(ByVal sender As ToolStripMenuItem, ByVal e As EventArgs) Handles mnuColor.Click
+        ind = sender.Tag
+        Me.lblColor.Text = "当前色块#" & ind
+    End Sub
+    ''' <summary>
+    ''' OK writes the painted cells into the world and redraws the map; both OK and Undo then read
+    ''' the section again, which drops what is painted.
+    ''' </summary>
+    Private Sub Fn_Click(ByVal sender As ToolStripButton, ByVal e As EventArgs)
+        If sender Is FnOk Then
+            For y As Integer = 0 To 15
+                For x As Integer = 0 To 15
+                    If c(x, y) <> -1 Then world(pZoom.X + x, pZoom.Y + y) = c(x, y)
+                Next
+            Next
+            frmMain.picWorld.Invalidate()
+        End If
+        ReadZoom()
     End Sub
 End Class

@@ -202,6 +202,37 @@ Friend Class frmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' picWorld.rect is the part of picWorld that pnl shows, in picWorld's own coordinates.
+    ''' </summary>
+    Public Sub UpdateRect()
+        picWorld.rect = Rectangle.Intersect(New Rectangle(-pnl.AutoScrollPosition.X, -pnl.AutoScrollPosition.Y,
+            pnl.ClientSize.Width, pnl.ClientSize.Height), New Rectangle(Point.Empty, picWorld.Size))
+    End Sub
+
+    Private Sub pic_MouseClick(ByVal sender As myPictureBox, ByVal e As MouseEventArgs)
+        If (e.Button = MouseButtons.Left) AndAlso picWorld.i > -1 Then
+            MoveZoom(e.Location)
+            frmEdit.ReadZoom()
+        End If
+    End Sub
+
+    Private Sub pic_MouseMove(ByVal sender As PictureBox, ByVal e As MouseEventArgs)
+        If sender.Tag = 1 AndAlso picWorld.i > -1 Then
+            MoveZoom(sender.Location + New Size(e.X - mZoom.X, e.Y - mZoom.Y))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Puts the section's top-left tile at pixel p of picWorld, on whole tiles and inside the
+    ''' 2500 x 1250 map, and places picZoom there.
+    ''' </summary>
+    Private Sub MoveZoom(ByVal p As Point)
+        Dim m As Int32 = 2 ^ picWorld.i
+        pZoom = New Point(Math.Min(Math.Max(p.X \ m, 0), 2500 - 16), Math.Min(Math.Max(p.Y \ m, 0), 1250 - 16))
+        picZoom.Location = New Point(pZoom.X * m, pZoom.Y * m)
+    End Sub
+
 #End Region
 
 End Class
