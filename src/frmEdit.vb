@@ -28,7 +28,11 @@ Friend Class frmEdit
     Public Sub ReadChip()
         On Error Resume Next
         ' The sheet is scaled to 256×1024, which is 16 columns of 16-px tiles.
-        Me.picChip.Image = mBitmap.网格(New Bitmap(New Bitmap(New System.IO.MemoryStream(myModule.chip0)), 256, 1024))
+        Dim old As Image = Me.picChip.Image
+        Using bmp As New Bitmap(New System.IO.MemoryStream(myModule.chip0)), sized As New Bitmap(bmp, 256, 1024)
+            Me.picChip.Image = mBitmap.网格(sized)
+        End Using
+        If old IsNot Nothing AndAlso old IsNot Me.picChip.Image Then old.Dispose()
     End Sub
     Public Sub ReadZoom()
         Me.lblRect.Text = 矩形(New Rectangle(pZoom, New Size(16, 16)))
@@ -55,6 +59,7 @@ Friend Class frmEdit
                     .DrawImage(Me.picChip.Image, _
                            New Rectangle(x * 16, y * 16, 16, 16), _
                            New Rectangle((ind Mod 16) * 16, (ind \ 16) * 16, 16, 16), GraphicsUnit.Pixel)
+                    .Dispose()
                 End With
                 c(x, y) = ind
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then

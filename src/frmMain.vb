@@ -114,6 +114,12 @@ Friend Class frmMain
         Dim i As Int32
         Dim strMsg As String
 
+        ' With no scale chosen (-1, as on first run) there is no map to export.
+        If tool.SelectedIndex = -1 Then
+            strMsg = "请先选择比例！" + vbCrLf
+            MsgBox(strMsg, MsgBoxStyle.Exclamation, Me.Text)
+            Exit Sub
+        End If
         With frm
             .Filter = "位图文件|*.bmp"
             .InitialDirectory = My.Application.Info.DirectoryPath

@@ -154,6 +154,8 @@ Module mBitmap
                 0, 16 * y - 1,
                 16 * w, 16 * y - 1)
         Next
+        graphics1.Dispose()
+        pen1.Dispose()
 
         Return bitmap1
     End Function

@@ -74,5 +74,18 @@ Public Class FileTests
                 Next
             Next
         Next
+
+        ' With no scale chosen there is no map: a message answers, and no file is asked for.
+        Run(Sub()
+                Start(-1)
+                Dim title As String = Nothing
+                WhenDialogOpens(Sub(f)
+                                    title = f.Text
+                                    f.Close()
+                                End Sub)
+                Forms.frmMain.staExport.PerformClick()
+                Assert.Equal(Forms.frmMain.Text, title)
+                Forms.frmMain.Close()
+            End Sub)
     End Sub
 End Class
