@@ -167,42 +167,42 @@ Module mBitmap
     Function 地图(i As Integer) As Byte()
         ' r is the tile size, since the sheet is 16 tiles wide.
         Dim r As Double = BitConverter.ToInt32(chip0, 18) / 16,
-            ms As Integer = BitConverter.ToInt32(chip0, 10)
+            dataOffset As Integer = BitConverter.ToInt32(chip0, 10)
 
         Dim bt As New MemoryStream
-        bt.Write(chip0, 0, ms)
+        bt.Write(chip0, 0, dataOffset)
         Dim bw As New BinaryWriter(bt)
 
         ' 2500*c is always a multiple of 4, so rows need no padding. size must fit an Integer: i=4
         ' gives 40000x20000 = 800,000,000 bytes, and i=5 overflows.
         Dim c As Integer = CInt(2 ^ i),
-            yLen As Integer = 2500 * c,
-            xLen As Integer = 1250 * c,
-            size As Integer = yLen * xLen,
-            filesize As Integer = ms + size
+            width As Integer = 2500 * c,
+            height As Integer = 1250 * c,
+            size As Integer = width * height,
+            filesize As Integer = dataOffset + size
         bt.Position = 2
         bw.Write(filesize)
         bt.Position = 18
-        bw.Write(yLen)
+        bw.Write(width)
         ' A negative height makes rows top-down, matching the write order below.
-        bw.Write(-xLen)
+        bw.Write(-height)
         bt.Position = 34
         bw.Write(size)
 
-        bt.Position = ms
+        bt.Position = dataOffset
 
-        For Mh As Integer = 0 To 1249
-            Dim chip As Short
+        For mapY As Integer = 0 To 1249
+            Dim tile As Short
             For py As Integer = 0 To c - 1
-                For MyY As Integer = 0 To 2499
-                    chip = world(MyY, Mh)
-                    Dim x As Integer = chip Mod 16,
-                        y As Integer = chip \ 16
+                For mapX As Integer = 0 To 2499
+                    tile = world(mapX, mapY)
+                    Dim x As Integer = tile Mod 16,
+                        y As Integer = tile \ 16
                     For px As Integer = 0 To c - 1
                         ' Samples every r/c-th sheet pixel; with r=16 and c=4, that is columns 0,
                         ' 4, 8 and 12 of a tile. The sheet is indexed as 64 tile rows stored
                         ' bottom-up with a row stride of 16*r.
-                        bw.Write(chip0(ms +
+                        bw.Write(chip0(dataOffset +
                              r * x + r / c * px +
                              16 * r * (64 * r - 1 -
                              r * y - r / c * py)))
@@ -221,49 +221,49 @@ Module mBitmap
 On Error Resume Next
         Dim c As Integer = CInt(2 ^ i),
             r As Double = BitConverter.ToInt32(chip0, 18) / 16,
-            ms As Integer = BitConverter.ToInt32(chip0, 10)
+            dataOffset As Integer = BitConverter.ToInt32(chip0, 10)
         Dim bt As New MemoryStream
-        bt.Write(chip0, 0, ms)
+        bt.Write(chip0, 0, dataOffset)
         Dim bw As New BinaryWriter(bt)
 
-        Dim yLen As Integer = rect.Width,
-            xLen As Integer = rect.Height
+        Dim width As Integer = rect.Width,
+            height As Integer = rect.Height
         ' rect width is arbitrary, so each row gets zero padding up to a multiple of 4.
-        Dim wdith As Integer = If((yLen Mod 4) = 0, yLen, ((yLen \ 4) + 1) * 4)
-        Dim size As Integer = wdith * xLen,
-            filesize As Integer = ms + size
+        Dim lineWidth As Integer = If((width Mod 4) = 0, width, ((width \ 4) + 1) * 4)
+        Dim size As Integer = lineWidth * height,
+            filesize As Integer = dataOffset + size
         bt.Position = 2
         bw.Write(filesize)
         bt.Position = 18
-        bw.Write(yLen)
-        bw.Write(-xLen)
+        bw.Write(width)
+        bw.Write(-height)
         bt.Position = 34
         bw.Write(size)
 
-        bt.Position = ms
+        bt.Position = dataOffset
 
-        Dim Mh As Integer, MyY As Integer, chip As Short
+        Dim mapY As Integer, mapX As Integer, tile As Short
         ' Walks every tile row touching rect and skips pixel rows outside it. With c=4, Top 6 and
         ' height 5, tiles 1 and 2 cover rows 4 to 11, and rows 4, 5 and 11 are skipped.
-        For Mh = rect.Top \ c To (rect.Top + xLen - 1) \ c
-            For red As Integer = 0 To c - 1
-                If c * Mh + red < rect.Top OrElse
-                        c * Mh + red > rect.Top + xLen - 1 Then Continue For
-                For MyY = rect.Left \ c To (rect.Left + yLen - 1) \ c
-                    chip = world(MyY, Mh)
-                    Dim x As Integer = chip Mod 16,
-                        y As Integer = chip \ 16
-                    For green As Integer = 0 To c - 1
-                        If c * MyY + green < rect.Left OrElse
-                                c * MyY + green > rect.Left + yLen - 1 Then Continue For
+        For mapY = rect.Top \ c To (rect.Top + height - 1) \ c
+            For py As Integer = 0 To c - 1
+                If c * mapY + py < rect.Top OrElse
+                        c * mapY + py > rect.Top + height - 1 Then Continue For
+                For mapX = rect.Left \ c To (rect.Left + width - 1) \ c
+                    tile = world(mapX, mapY)
+                    Dim x As Integer = tile Mod 16,
+                        y As Integer = tile \ 16
+                    For px As Integer = 0 To c - 1
+                        If c * mapX + px < rect.Left OrElse
+                                c * mapX + px > rect.Left + width - 1 Then Continue For
 
-                        bw.Write(chip0(ms +
-                            r * x + r / c * green +
+                        bw.Write(chip0(dataOffset +
+                            r * x + r / c * px +
                             16 * r * (64 * r - 1 -
-                            r * y - r / c * red)))
+                            r * y - r / c * py)))
                     Next
                 Next
-                For blue As Integer = yLen To wdith - 1
+                For px As Integer = width To lineWidth - 1
                     bw.Write(CByte(0))
                 Next
             Next
@@ -280,38 +280,38 @@ On Error Resume Next
 On Error Resume Next
         Dim c As Integer = 16,
             r As Double = BitConverter.ToInt32(chip0, 18) / 16,
-            ms As Integer = BitConverter.ToInt32(chip0, 10)
+            dataOffset As Integer = BitConverter.ToInt32(chip0, 10)
         Dim bt As New MemoryStream
-        bt.Write(chip0, 0, ms)
+        bt.Write(chip0, 0, dataOffset)
         Dim bw As New BinaryWriter(bt)
 
-        Dim yLen As Integer = 256,
-            xLen As Integer = 256
-        Dim wdith As Integer = If((yLen Mod 4) = 0, yLen, ((yLen \ 4) + 1) * 4)
-        Dim size As Integer = wdith * xLen,
-            filesize As Integer = ms + size
+        Dim width As Integer = 256,
+            height As Integer = 256
+        Dim lineWidth As Integer = If((width Mod 4) = 0, width, ((width \ 4) + 1) * 4)
+        Dim size As Integer = lineWidth * height,
+            filesize As Integer = dataOffset + size
         bt.Position = 2
         bw.Write(filesize)
         bt.Position = 18
-        bw.Write(yLen)
-        bw.Write(-xLen)
+        bw.Write(width)
+        bw.Write(-height)
         bt.Position = 34
         bw.Write(size)
 
-        bt.Position = ms
+        bt.Position = dataOffset
 
-        Dim Mh As Integer, MyY As Integer, chip As Short
-        For Mh = p.Y To p.Y + 15
-            For red As Integer = 0 To 15
-                For MyY = p.X To p.X + 15
-                    chip = world(MyY, Mh)
-                    Dim x As Integer = chip Mod 16,
-                        y As Integer = chip \ 16
-                    For green As Integer = 0 To 15
-                        bw.Write(chip0(ms +
-                            r * x + r / c * green +
+        Dim mapY As Integer, mapX As Integer, tile As Short
+        For mapY = p.Y To p.Y + 15
+            For py As Integer = 0 To c - 1
+                For mapX = p.X To p.X + 15
+                    tile = world(mapX, mapY)
+                    Dim x As Integer = tile Mod 16,
+                        y As Integer = tile \ 16
+                    For px As Integer = 0 To c - 1
+                        bw.Write(chip0(dataOffset +
+                            r * x + r / c * px +
                             16 * r * (64 * r - 1 -
-                            r * y - r / c * red)))
+                            r * y - r / c * py)))
                     Next
                 Next
             Next
