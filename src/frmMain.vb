@@ -111,7 +111,6 @@ Friend Class frmMain
     Public Sub Export()
         Dim frm As New SaveFileDialog()
         Dim bmp() As Byte
-        Dim i As Int32
         Dim strMsg As String
 
         ' With no scale chosen (-1, as on first run) there is no map to export.
@@ -124,8 +123,7 @@ Friend Class frmMain
             .Filter = "位图文件|*.bmp"
             .InitialDirectory = My.Application.Info.DirectoryPath
             If (.ShowDialog() = DialogResult.OK) Then
-                i = tool.SelectedIndex
-                bmp = mBitmap.地图(i)
+                bmp = mBitmap.地图(tool.SelectedIndex)
                 File.WriteAllBytes(.FileName, bmp)
                 strMsg = "导出完毕！" + vbCrLf
                 MsgBox(strMsg, MsgBoxStyle.Information, Me.Text)
@@ -141,7 +139,7 @@ Friend Class frmMain
         If TryCast(e.ClickedItem, ToolStripButton).Checked Then
         Else
             ' The button index is the zoom exponent: scale0 (1:16) is 0, and scale2 (1:4) is 2.
-            Dim i As Int32 = sender.Items.IndexOf(CType(e.ClickedItem, ToolStripItem))
+            Dim i As Int32 = sender.Items.IndexOf(e.ClickedItem)
 
             tool.SelectedIndex = i
             ResizePic(i)
@@ -165,11 +163,11 @@ Friend Class frmMain
             picZoom.Size = New Size(16, 16)
             picZoom.Location = New Point(0, 0)
         Else
-            picWorld.Size = New Size(2500 * 2 ^ i, 1250 * 2 ^ i)
+            picWorld.Size = New Size(2500 * m, 1250 * m)
             picZoom.Size = New Size(16 * m, 16 * m)
             ' pZoom is kept in unscaled units, so the frame is placed by multiplying it by m.
             picZoom.Location = New Point(pZoom.X * m, pZoom.Y * m)
-            pnl.ScrollControlIntoView(CType(picZoom, Control))
+            pnl.ScrollControlIntoView(picZoom)
         End If
     End Sub
 #End Region
