@@ -13,20 +13,20 @@ Module mWin32
             ByVal lpFileName As String) As Integer
 
 
-    Function getiniint(AppName As String, KeyName As String) As Integer
+    Function GetINIInt(AppName As String, KeyName As String) As Integer
         ' A missing key returns -1.
-        getiniint = GetPrivateProfileInt(AppName, KeyName, -1, ini)
+        GetINIInt = GetPrivateProfileInt(AppName, KeyName, -1, ini)
     End Function
-    Function getinistring(AppName As String, KeyName As String) As String
-        ' RV counts the characters copied, without the terminating null. Values longer than 254
-        ' characters come back cut, and a missing key gives an empty string.
-        Dim Dim1 As String = Space(255), RV As Integer, TrimNull As String = ""
-        RV = GetPrivateProfileString(AppName, KeyName, TrimNull, Dim1, 255, ini)
-        getinistring = Dim1.Substring(0, RV)
+    Function GetINIString(AppName As String, KeyName As String) As String
+        ' copied counts the characters copied, without the terminating null. Values longer than
+        ' 254 characters come back cut, and a missing key gives an empty string.
+        Dim buffer As String = Space(255), copied As Integer
+        copied = GetPrivateProfileString(AppName, KeyName, String.Empty, buffer, 255, ini)
+        GetINIString = buffer.Substring(0, copied)
     End Function
-    Function writeinistring(AppName As String, KeyName As String,
+    Function WriteINIString(AppName As String, KeyName As String,
             s As String)
         ' Returns nonzero on success.
-        writeinistring = WritePrivateProfileString(AppName, KeyName, s, ini)
+        WriteINIString = WritePrivateProfileString(AppName, KeyName, s, ini)
     End Function
 End Module

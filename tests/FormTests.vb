@@ -37,7 +37,7 @@ Public Class FormTests
                     .mnuExit.PerformClick()
                     Assert.False(.Visible)
                 End With
-                Assert.Equal(2, getiniint("CONFIG", "LastScale"))
+                Assert.Equal(2, GetINIInt("CONFIG", "LastScale"))
             End Sub)
     End Sub
 

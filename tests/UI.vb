@@ -33,8 +33,8 @@ Module UI
     Function Start(scale As Integer) As String
         Dim exe As String = MakeGame()
         pZoom = Point.Empty
-        writeinistring("PATH", "DK4MOD", exe)
-        writeinistring("CONFIG", "LastScale", scale)
+        WriteINIString("PATH", "DK4MOD", exe)
+        WriteINIString("CONFIG", "LastScale", scale)
         Forms.frmMain.Show()
         Application.DoEvents()
         Return exe
