@@ -3,7 +3,7 @@ Friend Class frmEdit
     ''' Tile index painted at each cell of the 16×16 section, indexed (x, y); -1 marks a cell not
     ''' painted yet.
     ''' </summary>
-    Friend c(15, 15) As Integer
+    Friend painted(15, 15) As Integer
 
     Public Sub New()
         InitializeComponent()
@@ -37,10 +37,11 @@ Friend Class frmEdit
     Public Sub ReadZoom()
         Me.lblRect.Text = 矩形(New Rectangle(pZoom, New Size(16, 16)))
         Me.picZoom.Image = 网格(地图聚焦部分像素(pZoom))
-        ' Every cell is reset for each new section, so c only holds edits made to this section.
+        ' Every cell is reset for each new section, so painted only holds edits made to this
+        ' section.
         For y As Integer = 0 To 15
             For x As Integer = 0 To 15
-                c(x, y) = -1 '掩码
+                painted(x, y) = -1 '掩码
             Next
         Next
     End Sub
@@ -53,18 +54,18 @@ Friend Class frmEdit
             Dim x As Integer = e.X \ 16
             Dim y As Integer = e.Y \ 16
             If e.Button = Windows.Forms.MouseButtons.Left Then
-                ' This draws on the screen only and leaves picZoom.Image unchanged, so c is the
-                ' record of the edit.
+                ' This draws on the screen only and leaves picZoom.Image unchanged, so painted is
+                ' the record of the edit.
                 With Me.picZoom.CreateGraphics
                     .DrawImage(Me.picChip.Image, _
                            New Rectangle(x * 16, y * 16, 16, 16), _
                            New Rectangle((ind Mod 16) * 16, (ind \ 16) * 16, 16, 16), GraphicsUnit.Pixel)
                     .Dispose()
                 End With
-                c(x, y) = ind
+                painted(x, y) = ind
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
                 ' The menu's item shows the cell's tile, painted or not.
-                mnuColor.Tag = If(c(x, y) <> -1, c(x, y), world(pZoom.X + x, pZoom.Y + y))
+                mnuColor.Tag = If(painted(x, y) <> -1, painted(x, y), world(pZoom.X + x, pZoom.Y + y))
                 mnuColor.Text = "色块#" & mnuColor.Tag
                 mnu.Show(sender, e.Location)
             End If
@@ -91,7 +92,7 @@ Friend Class frmEdit
         If sender Is FnOk Then
             For y As Integer = 0 To 15
                 For x As Integer = 0 To 15
-                    If c(x, y) <> -1 Then world(pZoom.X + x, pZoom.Y + y) = c(x, y)
+                    If painted(x, y) <> -1 Then world(pZoom.X + x, pZoom.Y + y) = painted(x, y)
                 Next
             Next
             frmMain.picWorld.Invalidate()
